@@ -16,7 +16,7 @@ Public Class Form90Rotation
             For Each fs In OpenFileDialog1.FileNames
                 ' InStrRev is 1-based and Substring is 0-based. For "C:\nc\P1.nc", Pos is 6, the
                 ' name is "P1.nc" and the folder is "C:\nc".
-                Pos = InStrRev(fs, "\")
+                Pos = InStrRev(fs, IO.Path.DirectorySeparatorChar)
                 sFname = fs.Substring(Pos)
                 ' The folder is taken from the first file only, and every later path is rebuilt
                 ' from DirName.
@@ -495,7 +495,7 @@ Public Class Form90Rotation
         frm1.ShowDialog()
     End Sub
 
-    Private Sub DataGridView1_CellBeginEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs)
+    Private Sub DataGridView1_CellBeginEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles DataGridView1.CellBeginEdit
         Dim X, Y As Integer
 
         X = DataGridView1.CurrentCellAddress.X
@@ -507,7 +507,7 @@ Public Class Form90Rotation
 
     End Sub
 
-    Private Sub DataGridView1_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DataGridView1_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellEndEdit
         Dim X, Y As Integer
         X = DataGridView1.CurrentCellAddress.X
         Y = DataGridView1.CurrentCellAddress.Y

@@ -24,10 +24,10 @@ Public Class FormAxisRotation
             DataGridView1.Rows.Clear()
 
             For Each FName In OpenFileDialog1.FileNames
-                ' InStrRev gives the 1-based position of the last "\". Example: "C:\NC\O1000"
+                ' InStrRev gives the 1-based position of the last separator. Example: "C:\NC\O1000"
                 ' gives 6, so the name is "O1000" and the folder is "C:\NC" without a trailing
-                ' backslash.
-                cnt = InStrRev(FName, "\")
+                ' separator.
+                cnt = InStrRev(FName, IO.Path.DirectorySeparatorChar)
                 FN = FName.Substring(cnt)
                 ' The folder is taken from the first selected file only. Every file is later
                 ' reopened through DirName.
@@ -580,7 +580,7 @@ Public Class FormAxisRotation
 
     End Sub
 
-    Private Sub DataGridView1_CellBeginEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs)
+    Private Sub DataGridView1_CellBeginEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles DataGridView1.CellBeginEdit
         'セルの色を変える
         Dim colnum, rownum As Integer
         colnum = DataGridView1.CurrentCellAddress.X    'column index
@@ -591,7 +591,7 @@ Public Class FormAxisRotation
         DataGridView1.Item(colnum, rownum).Style.ForeColor = Color.DarkBlue
     End Sub
 
-    Private Sub DataGridView1_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub DataGridView1_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellEndEdit
         Dim colnum, rownum As Integer
         colnum = DataGridView1.CurrentCellAddress.X    'column index
         rownum = DataGridView1.CurrentCellAddress.Y    'row index
