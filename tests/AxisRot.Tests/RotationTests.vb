@@ -1,0 +1,109 @@
+Public Class RotationTests
+    Private Const Src As String = "%" & vbLf & "G01X10.Y-20.Z-5.F300" & vbLf & "G02X0.Y0.J3.G41" & vbLf & "(X1 COMMENT)"
+
+    <Fact>
+    Public Sub AxisRotationWritesEachDirectionAndKeepsTheList()
+        Dim d = TestDir.Fresh()
+        File.WriteAllText(Path.Combine(d, "O1000"), Src)
+        Dim expect() As String = {"(AXIS ROTATION FROM Y MINUS)|G18|G01X10.Z-20.Y5.F300|G03X0.Z0.K3.G42",
+                                  "(AXIS ROTATION FROM X PLUS)|G19|G01Y10.Z-20.X-5.F300|G02Y0.Z0.K3.G41",
+                                  "(AXIS ROTATION FROM Y PLUS)|G18|G01X-10.Z-20.Y-5.F300|G02X0.Z0.K3.G41",
+                                  "(AXIS ROTATION FROM X MINUS)|G19|G01Y-10.Z-20.X5.F300|G03Y0.Z0.K3.G42"}
+        For n = 1 To 4
+            Dim f As New FormAxisRotation
+            Dim dlg As New Dialogs
+            f.Show()
+            f.DataGridView1.Rows.Add("O1000")
+            f.TextAdd.Text = "R" & n
+            f.RBtn2.Checked = True
+            Dim rb() As RadioButton = {f.RbtnYM, f.RbtnXP, f.RbtYP, f.RbtnXM}
+            rb(n - 1).Checked = True
+            dlg.Run(Sub() f.BtnStart.PerformClick())
+            Assert.Equal({"完了！"}, dlg.Messages)
+            Dim lines = File.ReadAllLines(Path.Combine(d, "O1000R" & n))
+            Assert.Equal("%|" & expect(n - 1) & "|(X1 COMMENT)", String.Join("|", lines))
+            f.Close()
+        Next
+        Dim g As New FormAxisRotation
+        g.Show()
+        Assert.Equal("R4", g.TextAdd.Text)
+        Assert.True(g.RbtnXM.Checked)
+        Assert.Equal("O1000R4", g.DataGridView1.Item(1, 0).Value)
+        g.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AxisRotationNamesAndMessages()
+        Dim d = TestDir.Fresh()
+        File.WriteAllText(Path.Combine(d, "A1"), "G00X1.")
+        Dim f As New FormAxisRotation
+        f.Show()
+        f.DataGridView1.Rows.Add("A1")
+        f.DataGridView1.Rows.Add("MISSING")
+        Dim dlg As New Dialogs
+        f.TextAdd.Text = ""
+        dlg.Run(Sub() f.BtnStart.PerformClick())
+        f.TextAdd.Text = "N"
+        f.RBtn3.Checked = True
+        dlg.Run(Sub() f.BtnStart.PerformClick())
+        Assert.Equal({"追加文字列がありません。", "ＮＣファイルがありません。"}, dlg.Messages)
+        Assert.True(File.Exists(Path.Combine(d, "A1.N")))
+        f.RBtn1.Checked = True
+        f.DataGridView1.Rows.RemoveAt(1)
+        dlg.Run(Sub() f.BtnStart.PerformClick())
+        Assert.True(File.Exists(Path.Combine(d, "NA1")))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub NinetyRotationRightLeftAndHalfTurnAndKeepsTheList()
+        Dim d = TestDir.Fresh()
+        File.WriteAllText(Path.Combine(d, "P1"), "%" & vbLf & "G01X10.Y-5.F100" & vbLf & "G03X0.Y0.I-5.J2.")
+        Dim expect() As String = {"(RIGHT 90 DEGREE ROTATION)|G01Y-10.X-5.F100|G03Y0.X0.J5.I2.",
+                                  "(LEFT 90 DEGREE ROTATION)|G01Y10.X5.F100|G03Y0.X0.J-5.I-2.",
+                                  "(180 DEGREE ROTATION)|G01X-10.Y5.F100|G03X0.Y0.I5.J-2."}
+        For rl = 1 To 3
+            Dim f As New Form90Rotation
+            Dim dlg As New Dialogs
+            f.Show()
+            f.DataGridView1.Rows.Add("P1")
+            f.TextAdd.Text = "R" & rl
+            f.RBtn2.Checked = True
+            Dim rb() As RadioButton = {f.RBtnMigi, f.RBtnHidari, f.RBtn180}
+            rb(rl - 1).Checked = True
+            dlg.Run(Sub() f.BtnStart.PerformClick())
+            Assert.Equal({"完了！"}, dlg.Messages)
+            Assert.Equal("%|" & expect(rl - 1), String.Join("|", File.ReadAllLines(Path.Combine(d, "P1R" & rl))))
+            f.Close()
+        Next
+        Dim g As New Form90Rotation
+        g.Show()
+        Assert.True(g.RBtn180.Checked)
+        Assert.Equal("P1R3", g.DataGridView1.Item(1, 0).Value)
+        g.Close()
+    End Sub
+
+    <Fact>
+    Public Sub EditRunsTheEditorOnTheSelectedFile()
+        Dim d = TestDir.Fresh()
+        File.WriteAllText(Path.Combine(d, "E1"), "G00X1.")
+        Dim script = Path.Combine(d, "ed.sh")
+        File.WriteAllText(script, "#!/bin/sh" & vbLf & "echo ""$1"" > """ & d & "/arg""" & vbLf)
+        Process.Start("chmod", "+x " & script).WaitForExit()
+        UseEditor = script
+        For Each f As Form In New Form() {New FormAxisRotation, New Form90Rotation}
+            File.Delete(Path.Combine(d, "arg"))
+            f.Show()
+            Dim grid As DataGridView = CallByName(f, "DataGridView1", CallType.Get)
+            grid.Rows.Add("E1")
+            grid.CurrentCell = grid.Item(0, 0)
+            CallByName(f, "btnEdit", CallType.Get).PerformClick()
+            For i = 1 To 50
+                If File.Exists(Path.Combine(d, "arg")) Then Exit For
+                Threading.Thread.Sleep(100)
+            Next
+            Assert.Equal(Path.Combine(d, "E1").Replace("/", "\").Replace("\", "/"), File.ReadAllText(Path.Combine(d, "arg")).Trim().Replace("\", "/"))
+            f.Close()
+        Next
+    End Sub
+End Class
