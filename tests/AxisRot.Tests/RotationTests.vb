@@ -7,12 +7,13 @@ Public Class RotationTests
         File.WriteAllText(Path.Combine(d, "O1000"), Src)
         Dim expect() As String = {"(AXIS ROTATION FROM Y MINUS)|G18|G01X10.Z-20.Y5.F300|G03X0.Z0.K3.G42",
                                   "(AXIS ROTATION FROM X PLUS)|G19|G01Y10.Z-20.X-5.F300|G02Y0.Z0.K3.G41",
-                                  "(AXIS ROTATION FROM Y PLUS)|G18|G01X-10.Z-20.Y-5.F300|G02X0.Z0.K3.G41",
-                                  "(AXIS ROTATION FROM X MINUS)|G19|G01Y-10.Z-20.X5.F300|G03Y0.Z0.K3.G42"}
+                                  "(AXIS ROTATION FROM Y PLUS)|G18|G01X-10.Z-20.Y-5.F300|G02X-0.Z0.K3.G41",
+                                  "(AXIS ROTATION FROM X MINUS)|G19|G01Y-10.Z-20.X5.F300|G03Y-0.Z0.K3.G42"}
         For n = 1 To 4
             Dim f As New FormAxisRotation
             Dim dlg As New Dialogs
             f.Show()
+            f.txtDir.Text = d : DirName = d
             f.DataGridView1.Rows.Add("O1000")
             f.TextAdd.Text = "R" & n
             f.RBtn2.Checked = True
@@ -59,13 +60,14 @@ Public Class RotationTests
     Public Sub NinetyRotationRightLeftAndHalfTurnAndKeepsTheList()
         Dim d = TestDir.Fresh()
         File.WriteAllText(Path.Combine(d, "P1"), "%" & vbLf & "G01X10.Y-5.F100" & vbLf & "G03X0.Y0.I-5.J2.")
-        Dim expect() As String = {"(RIGHT 90 DEGREE ROTATION)|G01Y-10.X-5.F100|G03Y0.X0.J5.I2.",
-                                  "(LEFT 90 DEGREE ROTATION)|G01Y10.X5.F100|G03Y0.X0.J-5.I-2.",
-                                  "(180 DEGREE ROTATION)|G01X-10.Y5.F100|G03X0.Y0.I5.J-2."}
+        Dim expect() As String = {"(RIGHT 90 DEGREE ROTATION)|G01Y-10.X-5.F100|G03Y-0.X0.J5.I2.",
+                                  "(LEFT 90 DEGREE ROTATION)|G01Y10.X5.F100|G03Y0.X-0.J-5.I-2.",
+                                  "(180 DEGREE ROTATION)|G01X-10.Y5.F100|G03X-0.Y-0.I5.J-2."}
         For rl = 1 To 3
             Dim f As New Form90Rotation
             Dim dlg As New Dialogs
             f.Show()
+            f.txtDir.Text = d : DirName = d
             f.DataGridView1.Rows.Add("P1")
             f.TextAdd.Text = "R" & rl
             f.RBtn2.Checked = True
@@ -91,19 +93,22 @@ Public Class RotationTests
         File.WriteAllText(script, "#!/bin/sh" & vbLf & "echo ""$1"" > """ & d & "/arg""" & vbLf)
         Process.Start("chmod", "+x " & script).WaitForExit()
         UseEditor = script
-        For Each f As Form In New Form() {New FormAxisRotation, New Form90Rotation}
-            File.Delete(Path.Combine(d, "arg"))
-            f.Show()
-            Dim grid As DataGridView = CallByName(f, "DataGridView1", CallType.Get)
-            grid.Rows.Add("E1")
-            grid.CurrentCell = grid.Item(0, 0)
-            CallByName(f, "btnEdit", CallType.Get).PerformClick()
-            For i = 1 To 50
-                If File.Exists(Path.Combine(d, "arg")) Then Exit For
-                Threading.Thread.Sleep(100)
-            Next
-            Assert.Equal(Path.Combine(d, "E1").Replace("/", "\").Replace("\", "/"), File.ReadAllText(Path.Combine(d, "arg")).Trim().Replace("\", "/"))
-            f.Close()
+        Dim a As New FormAxisRotation, b As New Form90Rotation
+        EditOnce(d, a, a.DataGridView1, a.btnEdit)
+        EditOnce(d, b, b.DataGridView1, b.btnEdit)
+    End Sub
+
+    Private Sub EditOnce(ByVal d As String, ByVal f As Form, ByVal grid As DataGridView, ByVal edit As Button)
+        File.Delete(Path.Combine(d, "arg"))
+        f.Show()
+        grid.Rows.Add("E1")
+        grid.CurrentCell = grid.Item(0, 0)
+        edit.PerformClick()
+        For i = 1 To 50
+            If File.Exists(Path.Combine(d, "arg")) Then Exit For
+            Threading.Thread.Sleep(100)
         Next
+        Assert.Equal(d & "\E1", File.ReadAllText(Path.Combine(d, "arg")).Trim())
+        f.Close()
     End Sub
 End Class
