@@ -1,0 +1,27 @@
+Public Class DisplayTests
+    <Fact>
+    Public Sub PlotWritesLinesAndPlaneArcs()
+        Dim d = TestDir.Fresh()
+        Dim nc = Path.Combine(d, "G17")
+        File.WriteAllText(nc, "%" & vbLf & "G01X10.Y0.F100" & vbLf & "G03X0.Y10.R10.")
+        Ssw = New StreamWriter(Path.Combine(d, "plot"))
+        Assert.Equal(0, ncplotX(1, 1, nc))
+        Ssw.Close()
+        Dim lines = File.ReadAllLines(Path.Combine(d, "plot"))
+        Assert.Equal({"1011", "0 0 0 10 0 0", "-9917"}, lines.Take(3))
+        Assert.Equal({0, 0, 0, 10, 10, 0, 0, 0, 10, 0, 3}, lines(3).Split(" "c).Select(Function(v) Math.Round(CDbl(v), 6)))
+    End Sub
+
+    <Fact>
+    Public Sub MachiningTimeOfLinesAndArcs()
+        Dim d = TestDir.Fresh()
+        Dim nc = Path.Combine(d, "T1")
+        File.WriteAllText(nc, "G00X10.Y0." & vbLf & "G01X40.F600" & vbLf & "G02X50.Y-10.R10." & vbLf & "G03X40.Y-20.I-10.")
+        FastX = 6000 : FastY = 6000 : FastZ = 3000 : G00Hosei = 0.5 : G01Hosei = 0.2
+        Pmd(3) = 0
+        GetNcTime3(nc)
+        Assert.Equal(0.6, NcTime0, 6)
+        Assert.Equal(10 + 30 + 20 * Math.PI, NcLeng, 6)
+        Assert.Equal(0.6 + 3.2 + 0.2 + 0.2 + 2 * Math.PI, NcTime, 6)
+    End Sub
+End Class
