@@ -24,4 +24,40 @@ Public Class DisplayTests
         Assert.Equal(10 + 30 + 20 * Math.PI, NcLeng, 6)
         Assert.Equal(0.6 + 3.2 + 0.2 + 0.2 + 2 * Math.PI, NcTime, 6)
     End Sub
+
+    <Fact>
+    Public Sub NcDispShowsThePathAndAnErrorFileNoWindow()
+        Dim d = TestDir.Fresh()
+        File.WriteAllText(Path.Combine(d, "C1"), "G01X10.Y0.F100" & vbLf & "G03X0.Y10.R10.")
+        File.WriteAllText(Path.Combine(d, "C2"), "G02X10.Y0.R5.G41F100")
+        English = False
+        Dim f As New FormAxisRotation
+        f.Show()
+        f.txtDir.Text = d : DirName = d
+        f.DataGridView1.Rows.Add("C1")
+        f.DataGridView1.Rows.Add("C2")
+        f.rbn1.Checked = True
+        Dim lime As Integer = 0, time As String = ""
+        Dim dlg As New Dialogs
+        dlg.OnForm = Sub(w)
+                         Dim g As FormGraphCircle = w
+                         time = g.lblTime.Text
+                         Dim bmp As Bitmap = g.PictureBox1.Image
+                         For x = 0 To bmp.Width - 1 Step 2
+                             For y = 0 To bmp.Height - 1 Step 2
+                                 If bmp.GetPixel(x, y).ToArgb = Color.Lime.ToArgb Then lime += 1
+                             Next
+                         Next
+                     End Sub
+        f.DataGridView1.CurrentCell = f.DataGridView1.Item(0, 0)
+        dlg.Run(Sub() f.btnDisp.PerformClick())
+        Assert.Single(dlg.Opened)
+        Assert.True(lime > 20)
+        Assert.Contains(NcTime.ToString("F1"), time)
+        f.DataGridView1.CurrentCell = f.DataGridView1.Item(0, 1)
+        dlg.Run(Sub() f.btnDisp.PerformClick())
+        Assert.Single(dlg.Opened)
+        Assert.Equal({" **エラー**　G02,G03 モードで G41,G42,G40 がある。", "エラーがあるので描画できません。"}, dlg.Messages)
+        f.Close()
+    End Sub
 End Class
