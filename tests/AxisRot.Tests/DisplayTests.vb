@@ -60,4 +60,42 @@ Public Class DisplayTests
         Assert.Equal({" **エラー**　G02,G03 モードで G41,G42,G40 がある。", "エラーがあるので描画できません。"}, dlg.Messages)
         f.Close()
     End Sub
+
+    <Fact>
+    Public Sub OverlayOfTwoChosenFilesKeepsItsSettings()
+        Dim d = TestDir.Fresh()
+        File.WriteAllText(Path.Combine(d, "A"), "G01X10.Y0.F100")
+        File.WriteAllText(Path.Combine(d, "B"), "G18" & vbLf & "G01Z10.X5.F100")
+        ColorNC1 = Color.Red : ColorNC2 = Color.Blue
+        Dim f As New FormNCdisp
+        f.Show()
+        f.txtFile1.Text = Path.Combine(d, "A")
+        f.txtFile2.Text = Path.Combine(d, "MISSING")
+        Dim dlg As New Dialogs
+        dlg.Run(Sub() f.btnDisp.PerformClick())
+        Assert.Equal({"両方または片方のファイルが存在しません。"}, dlg.Messages)
+        f.txtFile2.Text = Path.Combine(d, "B")
+        Dim red As Integer = 0
+        dlg.OnForm = Sub(w)
+                         Dim bmp As Bitmap = CType(w, FormGraphDispNC).PictureBox1.Image
+                         For x = 0 To bmp.Width - 1
+                             For y = 0 To bmp.Height - 1 Step 2
+                                 If bmp.GetPixel(x, y).ToArgb = Color.Red.ToArgb Then red += 1
+                             Next
+                         Next
+                     End Sub
+        dlg.Run(Sub() f.btnDisp.PerformClick())
+        Assert.Single(dlg.Opened)
+        Assert.True(red > 20)
+        Assert.Equal({"1011", "0 0 0 5 0 10", "-9999"}, File.ReadAllLines(Path.Combine(d, "File40")))
+        f.Close()
+        ColorNC1 = Color.Empty
+        Dim lines = File.ReadAllLines(Path.Combine(d, "DispNC.ini"))
+        Assert.Equal(Color.Red.ToArgb.ToString, lines(6))
+        Dim g As New FormNCdisp
+        g.Show()
+        Assert.Equal(Path.Combine(d, "B"), g.txtFile2.Text)
+        Assert.Equal(Color.Blue.ToArgb, ColorNC2.ToArgb)
+        g.Close()
+    End Sub
 End Class

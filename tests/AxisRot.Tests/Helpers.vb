@@ -36,12 +36,13 @@ Public Class Dialogs
 End Class
 
 Public Module TestDir
-    ''' <summary>A fresh folder that Curdr and DirName point at.</summary>
+    ''' <summary>A fresh folder that Curdr and DirName point at; messages in Japanese.</summary>
     Public Function Fresh() As String
         Dim d As String = Path.Combine(Path.GetTempPath(), "axisrot-" & Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(d)
         Globals.Curdr = d
         Globals.DirName = d
+        Globals.English = False
         Return d
     End Function
 End Module
