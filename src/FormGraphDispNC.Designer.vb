@@ -41,8 +41,6 @@ Partial Class FormGraphDispNC
         Me.cmbView.Size = New System.Drawing.Size(80, 20)
         Me.cmbView.TabIndex = 1
         '
-        '
-        '
         'btnClose
         '
         Me.btnClose.Location = New System.Drawing.Point(532, 8)
