@@ -46,3 +46,17 @@ Public Module TestDir
         Return d
     End Function
 End Module
+
+Public Module FileDialogs
+    ''' <summary>Types a path into Mono's open-file window and presses its Open button.</summary>
+    Public Sub Pick(ByVal w As Form, ByVal file As String)
+        Dim all As New List(Of Control)
+        Dim walk As Action(Of Control) = Sub(c)
+                                             all.Add(c)
+                                             For Each k As Control In c.Controls : walk(k) : Next
+                                         End Sub
+        walk(w)
+        all.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+        all.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+    End Sub
+End Module

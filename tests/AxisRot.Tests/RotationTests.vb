@@ -13,8 +13,11 @@ Public Class RotationTests
             Dim f As New FormAxisRotation
             Dim dlg As New Dialogs
             f.Show()
-            f.txtDir.Text = d : DirName = d
-            f.DataGridView1.Rows.Add("O1000")
+            dlg.OnForm = Sub(w) FileDialogs.Pick(w, Path.Combine(d, "O1000"))
+            DirName = ""
+            dlg.Run(Sub() f.BtnSelect.PerformClick())
+            Assert.Equal(d, DirName)
+            dlg.OnForm = Nothing
             f.TextAdd.Text = "R" & n
             f.RBtn2.Checked = True
             Dim rb() As RadioButton = {f.RbtnYM, f.RbtnXP, f.RbtYP, f.RbtnXM}
@@ -67,8 +70,11 @@ Public Class RotationTests
             Dim f As New Form90Rotation
             Dim dlg As New Dialogs
             f.Show()
-            f.txtDir.Text = d : DirName = d
-            f.DataGridView1.Rows.Add("P1")
+            dlg.OnForm = Sub(w) FileDialogs.Pick(w, Path.Combine(d, "P1"))
+            DirName = ""
+            dlg.Run(Sub() f.BtnSelect.PerformClick())
+            Assert.Equal(d, DirName)
+            dlg.OnForm = Nothing
             f.TextAdd.Text = "R" & rl
             f.RBtn2.Checked = True
             Dim rb() As RadioButton = {f.RBtnMigi, f.RBtnHidari, f.RBtn180}
