@@ -98,4 +98,37 @@ Public Class DisplayTests
         Assert.Equal(Color.Blue.ToArgb, ColorNC2.ToArgb)
         g.Close()
     End Sub
+
+    <Fact>
+    Public Sub Disp2FileOverlaysSourceAndResultInTheSavedColours()
+        Dim d = TestDir.Fresh()
+        File.WriteAllText(Path.Combine(d, "S"), "G01X10.Y0.F100" & vbLf & "G03X0.Y10.R10.")
+        File.WriteAllLines(Path.Combine(d, "DispNC.ini"), {"", "", "True", "True", "1", d, Color.Red.ToArgb.ToString, Color.Blue.ToArgb.ToString})
+        ColorNC1 = Color.Empty : ColorNC2 = Color.Empty
+        Dim f As New FormAxisRotation
+        f.Show()
+        f.txtDir.Text = d : DirName = d
+        f.DataGridView1.Rows.Add("S")
+        f.TextAdd.Text = "R" : f.RBtn2.Checked = True : f.RbtnYM.Checked = True : f.rbn1.Checked = True
+        Dim dlg As New Dialogs
+        dlg.Run(Sub() f.BtnStart.PerformClick())
+        Dim red As Integer = 0, blue As Integer = 0
+        dlg.OnForm = Sub(w)
+                         Dim bmp As Bitmap = CType(w, FormGraphDispNC).PictureBox1.Image
+                         For x = 0 To bmp.Width - 1
+                             For y = 0 To bmp.Height - 1
+                                 If bmp.GetPixel(x, y).ToArgb = Color.Red.ToArgb Then red += 1
+                                 If bmp.GetPixel(x, y).ToArgb = Color.Blue.ToArgb Then blue += 1
+                             Next
+                         Next
+                     End Sub
+        f.DataGridView1.CurrentCell = f.DataGridView1.Item(0, 0)
+        dlg.Run(Sub() f.btnDispAll.PerformClick())
+        Assert.Single(dlg.Opened)
+        Assert.True(red > 20 And blue > 20)
+        Dim lines = File.ReadAllLines(Path.Combine(d, "File40"))
+        Assert.Equal("-9918", lines(2))
+        Assert.Equal({0, 0, 0, 10, 10, 0, 0, 0, 0, 10, 2}, lines(3).Split(" "c).Select(Function(v) Math.Round(CDbl(v), 6)))
+        f.Close()
+    End Sub
 End Class
