@@ -41,14 +41,24 @@ Public Class MainTests
         s.Show()
         s.txtFastX.Text = "abc"
         dlg.Run(Sub() s.btnOK.PerformClick())
-        Assert.Equal(6000, FastX)
-        s.txtFastX.Text = "7000"
-        s.txtG00.Text = "0.7"
-        s.btnOK.PerformClick()
         Assert.Equal({"数値を入力してください。"}, dlg.Messages)
+        Assert.Equal(6000, FastX)
+        s.Close()
+        dlg.OnForm = Sub(w)
+                         Dim t As FormSet = w
+                         t.txtFastX.Text = "7000"
+                         t.txtG00.Text = "0.7"
+                         t.btnOK.PerformClick()
+                     End Sub
+        dlg.Run(Sub() f.btnSet.PerformClick())
         Assert.Equal(7000, FastX)
         f.Close()
         Assert.Equal({"myedit", "7000", "5000", "3000", "0.7", "0.2"}, File.ReadAllLines(Path.Combine(Application.StartupPath, "Parameter.ini")))
+        FastX = 0
+        Dim g As New FormMain
+        g.Show()
+        Assert.Equal(7000, FastX)
+        g.Close()
     End Sub
 
     <Fact>
@@ -88,10 +98,11 @@ Public Class MainTests
     End Sub
 
     <Fact>
-    Public Sub NewsWindowOpens()
+    Public Sub NewsWindowOpensFromTheLink()
         Dim f = OpenMain("ENGLISH" & vbLf & "ON")
-        Dim w As New FormWeb
-        w.Show()
+        Dim raise = GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        raise.Invoke(f.LinkLabel1, {New LinkLabelLinkClickedEventArgs(f.LinkLabel1.Links(0))})
+        Dim w = Application.OpenForms.OfType(Of FormWeb).Single
         Assert.Equal("New Information", w.Text)
         w.Close()
         f.Close()
