@@ -17,6 +17,12 @@ Public Class MainTests
         Assert.Equal(5000, FastY)
         Assert.Equal(0.2, G01Hosei)
         f.Close()
+        File.WriteAllText(Path.Combine(Application.StartupPath, "Parameter.ini"), "ed" & vbLf & "abc")
+        Dim g As New FormMain, dlg As New Dialogs
+        dlg.Run(Sub() g.Show())
+        Assert.Contains("Parameter.iniファイルが読めません。", dlg.Messages.Single)
+        GC.Collect() : GC.WaitForPendingFinalizers() ' Load leaves the reader open after the error
+        g.Close()
     End Sub
 
     <Fact>
