@@ -17,7 +17,7 @@ Public Class FormGraphCircle
 
     Private Sub cmbView_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbView.SelectedIndexChanged
         PictureBox1.Image = DrawPlot(PictureBox1.Width, PictureBox1.Height, cmbView.SelectedIndex, _
-                                     New String() {Curdr & "\File10"}, New Color() {Color.Empty})
+                                     New String() {Curdr & "\File10"}, New Color() {Color.Lime})
     End Sub
 
     Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click

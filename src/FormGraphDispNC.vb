@@ -14,7 +14,7 @@ Public Class FormGraphDispNC
 
     Private Sub cmbView_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbView.SelectedIndexChanged
         Dim files As New List(Of String), colors As New List(Of Color)
-        If DispNC1 Then files.Add(Curdr & "\File30") : colors.Add(ColorNC1)
+        If DispNC1 Then files.Add(Curdr & "\File30") : colors.Add(If(ColorNC1 = Color.Empty, Color.Lime, ColorNC1))
         If DispNC2 Then files.Add(Curdr & "\File40") : colors.Add(If(ColorNC2 = Color.Empty, Color.Magenta, ColorNC2))
         PictureBox1.Image = DrawPlot(PictureBox1.Width, PictureBox1.Height, cmbView.SelectedIndex, files.ToArray, colors.ToArray)
     End Sub

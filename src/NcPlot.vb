@@ -77,8 +77,8 @@ Module NcPlot
     End Sub
 
     ''' <summary>
-    ''' Draws the plot files on a black picture of w x h in the given view, each in its colour (an
-    ''' Empty colour draws in Lime), with the origin marked.
+    ''' Draws the plot files on a black picture of w x h in the given view, each in its colour, with
+    ''' the origin marked.
     ''' </summary>
     Public Function DrawPlot(ByVal w As Integer, ByVal h As Integer, ByVal view As Integer, ByVal files() As String, ByVal colors() As Color) As Bitmap
         Dim bmp As New Bitmap(w, h)
@@ -92,7 +92,6 @@ Module NcPlot
         setscale(w, h, 0.9)
         zahyokei(New Pen(Color.DeepSkyBlue, 1))
         For k = 0 To files.Length - 1
-            If colors(k) = Color.Empty Then colors(k) = Color.Lime
             PlotFile(files(k), New Pen(colors(k), 1))
         Next
         grp.Dispose()
