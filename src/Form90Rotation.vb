@@ -350,7 +350,7 @@ Public Class Form90Rotation
             Exit Sub
         End If
 
-        NcFile = DirName & "\" & fname
+        NcFile = DirName & IO.Path.DirectorySeparatorChar & fname
         If System.IO.File.Exists(NcFile) = False Then
             If English = True Then
                 MsgBox("There is not a File.", , "Error")

@@ -424,7 +424,7 @@ Public Class FormAxisRotation
             Exit Sub
         End If
 
-        NcFile = DirName & "\" & bb
+        NcFile = DirName & IO.Path.DirectorySeparatorChar & bb
         If IO.File.Exists(NcFile) = False Then
             If English Then
                 MsgBox("There is not a File.", MsgBoxStyle.OkOnly, "Error")

@@ -96,7 +96,7 @@ Public Class RotationTests
         Dim d = TestDir.Fresh()
         File.WriteAllText(Path.Combine(d, "E1"), "G00X1.")
         Dim script = Path.Combine(d, "ed.sh")
-        File.WriteAllText(script, "#!/bin/sh" & vbLf & "echo ""$1"" > """ & d & "/arg""" & vbLf)
+        File.WriteAllText(script, "#!/bin/sh" & vbLf & "cp ""$1"" """ & d & "/a"" && mv """ & d & "/a"" """ & d & "/arg""" & vbLf)
         Process.Start("chmod", "+x " & script).WaitForExit()
         UseEditor = script
         Dim a As New FormAxisRotation, b As New Form90Rotation
@@ -114,7 +114,8 @@ Public Class RotationTests
             If File.Exists(Path.Combine(d, "arg")) Then Exit For
             Threading.Thread.Sleep(100)
         Next
-        Assert.Equal(d & "\E1", File.ReadAllText(Path.Combine(d, "arg")).Trim())
+        Assert.True(File.Exists(Path.Combine(d, "arg")), "the editor got no readable file")
+        Assert.Equal("G00X1.", File.ReadAllText(Path.Combine(d, "arg")))
         f.Close()
     End Sub
 End Class
