@@ -386,7 +386,7 @@ Partial Class FormAxisRotation
         DataGridViewCellStyle34.SelectionForeColor = System.Drawing.SystemColors.HighlightText
         DataGridViewCellStyle34.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
         Me.DataGridView1.RowHeadersDefaultCellStyle = DataGridViewCellStyle34
-        Me.DataGridView1.RowTemplate.Height = 21
+        Me.DataGridView1.RowTemplate.Height = 24
         Me.DataGridView1.Size = New System.Drawing.Size(386, 271)
         Me.DataGridView1.TabIndex = 1
         '

@@ -11,15 +11,17 @@ Public Class Dialogs
 
     Public Sub Run(ByVal action As Action)
         Dim known As New List(Of Form)(Application.OpenForms.Cast(Of Form))
+        Dim boxes As New List(Of Form)
         Dim t As New Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
                                    If known.Contains(f) OrElse Not f.Visible Then Continue For
-                                   known.Add(f)
                                    Dim field = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                                    If field IsNot Nothing Then
-                                       Messages.Add(CStr(field.GetValue(f)))
+                                       ' A box closed while it is still being shown stays open, so it is closed on every tick.
+                                       If Not boxes.Contains(f) Then boxes.Add(f) : Messages.Add(CStr(field.GetValue(f)))
                                    Else
+                                       known.Add(f)
                                        Opened.Add(f)
                                        If OnForm IsNot Nothing Then OnForm(f)
                                    End If
@@ -59,4 +61,21 @@ Public Module FileDialogs
         all.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
         all.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
     End Sub
+End Module
+
+Public Module Screen
+    ''' <summary>Whether anything but the background is drawn inside a grid cell, as on the screen.</summary>
+    Public Function CellShowsText(ByVal grid As DataGridView, ByVal col As Integer, ByVal row As Integer) As Boolean
+        Dim bmp As New Bitmap(grid.Width, grid.Height)
+        grid.DrawToBitmap(bmp, New Rectangle(0, 0, grid.Width, grid.Height))
+        Dim r = grid.GetCellDisplayRectangle(col, row, False)
+        r.Inflate(-3, -3)
+        Dim back = bmp.GetPixel(r.Right - 1, r.Bottom - 1)
+        For x = r.Left To r.Right - 1
+            For y = r.Top To r.Bottom - 1
+                If bmp.GetPixel(x, y) <> back Then Return True
+            Next
+        Next
+        Return False
+    End Function
 End Module

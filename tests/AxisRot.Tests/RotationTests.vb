@@ -33,6 +33,7 @@ Public Class RotationTests
         Assert.Equal("R4", g.TextAdd.Text)
         Assert.True(g.RbtnXM.Checked)
         Assert.Equal("O1000R4", g.DataGridView1.Item(1, 0).Value)
+        Assert.True(CellShowsText(g.DataGridView1, 1, 0))
         g.Close()
     End Sub
 
@@ -88,6 +89,7 @@ Public Class RotationTests
         g.Show()
         Assert.True(g.RBtn180.Checked)
         Assert.Equal("P1R3", g.DataGridView1.Item(1, 0).Value)
+        Assert.True(CellShowsText(g.DataGridView1, 1, 0))
         g.Close()
     End Sub
 
