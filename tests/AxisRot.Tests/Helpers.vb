@@ -63,19 +63,20 @@ Public Module FileDialogs
     End Sub
 End Module
 
-Public Module Screen
+Public Module GridCells
     ''' <summary>Whether anything but the background is drawn inside a grid cell, as on the screen.</summary>
     Public Function CellShowsText(ByVal grid As DataGridView, ByVal col As Integer, ByVal row As Integer) As Boolean
-        Dim bmp As New Bitmap(grid.Width, grid.Height)
-        grid.DrawToBitmap(bmp, New Rectangle(0, 0, grid.Width, grid.Height))
-        Dim r = grid.GetCellDisplayRectangle(col, row, False)
-        r.Inflate(-3, -3)
-        Dim back = bmp.GetPixel(r.Right - 1, r.Bottom - 1)
-        For x = r.Left To r.Right - 1
-            For y = r.Top To r.Bottom - 1
-                If bmp.GetPixel(x, y) <> back Then Return True
+        Using bmp As New Bitmap(grid.Width, grid.Height)
+            grid.DrawToBitmap(bmp, New Rectangle(0, 0, grid.Width, grid.Height))
+            Dim r = grid.GetCellDisplayRectangle(col, row, False)
+            r.Inflate(-3, -3)
+            Dim back = bmp.GetPixel(r.Right - 1, r.Bottom - 1)
+            For x = r.Left To r.Right - 1
+                For y = r.Top To r.Bottom - 1
+                    If bmp.GetPixel(x, y) <> back Then Return True
+                Next
             Next
-        Next
+        End Using
         Return False
     End Function
 End Module
