@@ -777,7 +777,7 @@ Module DispModule
         DrawStr("X", whitet, font, Qx)
         DrawStr("Y", whitet, font, Qy)
         DrawStr("Z", whitet, font, Qz)
-
+        patlet.Dispose() : whitet.Dispose() : font.Dispose()
 
     End Sub
     ''' <summary>
@@ -2375,9 +2375,9 @@ Module DispModule
     Public iofs As Integer
     Public itype As Integer
     ''' <summary>
-    ''' Reads up to Nb numbers from a line into Out. If the line holds an X or Y, each number goes
-    ''' to the slot of the letter before it (X 1, Y 2, Z 3). Otherwise bare numbers fill slots 1, 2,
-    ''' 3 in order, as in "10 20 5". Returns True when at least one number was read.
+    ''' Reads up to Nb numbers from a line into Out. If the line holds an X, Y or Z, each number
+    ''' goes to the slot of the letter before it (X 1, Y 2, Z 3). Otherwise bare numbers fill slots
+    ''' 1, 2, 3 in order, as in "10 20 5". Returns True when at least one number was read.
     ''' </summary>
     Function GetData(ByVal tani As Double, ByVal NCflag As Integer, ByVal StrLine As String, ByVal Nb As Integer, ByRef Out() As Double) As Boolean
         '  読み込み    xyz + data
@@ -2407,13 +2407,13 @@ Module DispModule
             Dim Qxn As Integer, Qyn As Integer
             Qxn = InStr(StrLine, "X")
             Qyn = InStr(StrLine, "Y")
-            If Qxn = 0 And Qyn = 0 Then
+            If Qxn = 0 And Qyn = 0 And InStr(StrLine, "Z") = 0 Then
                 ic = 0
             Else
                 ic = 1
             End If
 
-            ' With NCflag = 1, a line without X or Y is ignored and earlier values stay.
+            ' With NCflag = 1, a line without X, Y or Z is ignored and earlier values stay.
             If Not (ic = 0 And NCflag = 1) Then
                 Do While True
                     If icx >= nLen Then Exit Do
@@ -2456,8 +2456,8 @@ Module DispModule
     End Function
 
     ''' <summary>
-    ''' Same as GetData, and also reports through istat whether the line had X or Y (1) or was read
-    ''' by position (0).
+    ''' Same as GetData, and also reports through istat whether the line had X, Y or Z (1) or was
+    ''' read by position (0).
     ''' </summary>
     Function GetData2(ByVal tani As Double, ByVal NCflag As Integer, ByVal StrLine As String, ByVal Nb As Integer, ByRef Out() As Double, ByRef istat As Integer) As Boolean
         '  読み込み    xyz + data
@@ -2483,7 +2483,7 @@ Module DispModule
             Dim Qxn As Integer, Qyn As Integer
             Qxn = InStr(StrLine, "X")
             Qyn = InStr(StrLine, "Y")
-            If Qxn = 0 And Qyn = 0 Then
+            If Qxn = 0 And Qyn = 0 And InStr(StrLine, "Z") = 0 Then
                 istat = 0
             Else
                 istat = 1
@@ -2607,14 +2607,13 @@ Module DispModule
             wf = 0
             Feed = 0
 
-            ' Each run starts in G00, G17, no compensation, G90, at the origin. movf copies only X
-            ' and Y, so Pmd(3) keeps its value from earlier use.
+            ' Each run starts in G00, G17, no compensation, G90, at the origin.
             igx(1) = 0
             igx(2) = 17
             igx(3) = 0
             igx(4) = 90
             hpp(1) = 0 : hpp(2) = 0 : hpp(3) = 0
-            movf(2, hpp, Pmd)
+            movf(3, hpp, Pmd)
             Cheimen = 17
 
             Do
@@ -2729,7 +2728,7 @@ Module DispModule
             Return 0
         Catch ex As Exception
             MsgBox(ex.Message)
-            Ssr.Close()
+            If Ssr IsNot Nothing Then Ssr.Close()
             Return 1
         End Try
 
@@ -2744,6 +2743,7 @@ Module DispModule
         '=== NCコードファイルより時間を計算する ===
 
         Dim aa As String, bb As String
+        Dim Ssr2 As System.IO.StreamReader = Nothing
         Dim leng As Integer
         Dim icode As Char
         Dim DifXYZa(3) As Double, DifXYZb(3) As Double
@@ -2774,7 +2774,7 @@ Module DispModule
             igx(3) = 0
             igx(4) = 90
             hpp(1) = 0 : hpp(2) = 0 : hpp(3) = 0
-            movf(2, hpp, Pmd)
+            movf(3, hpp, Pmd)
             Cheimen = 17
 
             Do
@@ -2791,7 +2791,7 @@ Module DispModule
 
                     Else
                         If aa.StartsWith("M98") Or aa.StartsWith("CALL") Then
-                            Dim Ssr2 As New System.IO.StreamReader(FilePathY)
+                            Ssr2 = New System.IO.StreamReader(FilePathY)
                             Do
                                 bb = Ssr2.ReadLine()
                                 If bb Is Nothing Then
@@ -2826,6 +2826,9 @@ Module DispModule
                                             If igx(17) = 0 Then            '2017.12.11
                                                 '                                       取得値のxyz=現在のxyz なら    2017.12.12 16;32
                                             ElseIf Math.Abs(Pmd(1) - out(1)) < 0.01 And Math.Abs(Pmd(2) - out(2)) < 0.01 And Math.Abs(Pmd(3) - out(3)) < 0.01 And igx(1) < 2 Then
+                                            ElseIf igx(5) = 92 Then                     ' as in the main program
+                                                Pmd(1) = out(1) : Pmd(2) = out(2)
+                                                If out(3) <> 0 Then Pmd(3) = out(3)
                                             Else
 
                                                 DifXYZa(1) = Math.Abs(out(1) - Pmd(1))
@@ -2976,7 +2979,9 @@ abc:        Ssr.Close()
             Return 1
         Catch ex As Exception
             MsgBox(ex.Message)
-            Ssr.Close()
+            If Ssr IsNot Nothing Then Ssr.Close()
+            If Ssr2 IsNot Nothing Then Ssr2.Close()
+            Return 1
         End Try
 
     End Function
@@ -2988,6 +2993,7 @@ abc:        Ssr.Close()
         '=== NCコードファイルより時間を計算する ===
 
         Dim aa As String, bb As String
+        Dim Ssr2 As System.IO.StreamReader = Nothing
         Dim leng As Integer
         Dim icode As Char
         Dim DifXYZa(3) As Double, DifXYZb(3) As Double
@@ -3018,7 +3024,7 @@ abc:        Ssr.Close()
             igx(3) = 0
             igx(4) = 90
             hpp(1) = 0 : hpp(2) = 0 : hpp(3) = 0
-            movf(2, hpp, Pmd)
+            movf(3, hpp, Pmd)
             Cheimen = 17
 
             Do
@@ -3035,7 +3041,7 @@ abc:        Ssr.Close()
 
                     Else
                         If aa.StartsWith("M98") Or aa.StartsWith("CALL") Then
-                            Dim Ssr2 As System.IO.StreamReader, bb2 As String
+                            Dim bb2 As String
                             ' "M98P1234" opens "O1234": the rest of the line after M98, with every
                             ' P turned into O. "CALL" drops five characters (CALL plus one
                             ' separator), so "CALL SUB1" opens "SUB1". Any trailing text becomes
@@ -3085,6 +3091,9 @@ abc:        Ssr.Close()
                                             If igx(17) = 0 Then            '2017.12.11
                                                 '                                       取得値のxyz=現在のxyz なら    2017.12.12 16;32
                                             ElseIf Math.Abs(Pmd(1) - out(1)) < 0.01 And Math.Abs(Pmd(2) - out(2)) < 0.01 And Math.Abs(Pmd(3) - out(3)) < 0.01 And igx(1) < 2 Then
+                                            ElseIf igx(5) = 92 Then                     ' as in the main program
+                                                Pmd(1) = out(1) : Pmd(2) = out(2)
+                                                If out(3) <> 0 Then Pmd(3) = out(3)
                                             Else
 
                                                 DifXYZa(1) = Math.Abs(out(1) - Pmd(1))
@@ -3233,7 +3242,9 @@ abc:        Ssr.Close()
             Return 1
         Catch ex As Exception
             MsgBox(ex.Message)
-            Ssr.Close()
+            If Ssr IsNot Nothing Then Ssr.Close()
+            If Ssr2 IsNot Nothing Then Ssr2.Close()
+            Return 1
         End Try
 
     End Function

@@ -166,8 +166,10 @@ Public Class Form90Rotation
 
             If rl = 1 Then
                 '右９０
+                ' W and a line feed hold Y and J for the exchange. No line read from a file holds a
+                ' line feed, so an H word, such as a tool length offset, stays as it is.
                 str = str.Replace("Y", "W")
-                str = str.Replace("J", "H")
+                str = str.Replace("J", vbLf)
                 str = str.Replace("X", "Y-")
                 str = str.Replace("I", "J-")
                 ' Removes the double minus left when a negative value is negated, so X-5 becomes
@@ -175,16 +177,16 @@ Public Class Form90Rotation
                 ' "Y-10.X-5.".
                 str = str.Replace("--", "")
                 str = str.Replace("W", "X")
-                str = str.Replace("H", "I")
+                str = str.Replace(vbLf, "I")
             ElseIf rl = 2 Then
                 '左９０
                 str = str.Replace("X", "W")
-                str = str.Replace("I", "H")
+                str = str.Replace("I", vbLf)
                 str = str.Replace("Y", "X-")
                 str = str.Replace("J", "I-")
                 str = str.Replace("--", "")
                 str = str.Replace("W", "Y")
-                str = str.Replace("H", "J")
+                str = str.Replace(vbLf, "J")
             Else
                 '１８０°
                 str = str.Replace("X", "X-")

@@ -179,8 +179,9 @@ Public Class FormAxisRotation
     ''' <summary>
     ''' Rewrites each line held in ListBox2 for the chosen direction (AxisFlag 1 to 4). Letters are
     ''' swapped with plain Replace calls, so every matching letter in the line is changed, not just
-    ''' the address words. W and G04/G43 serve as temporary holders, which makes each swap an
-    ''' exchange. Example with AxisFlag 1: "G02 X10. Y20. Z-5. J3." becomes "G03 X10. Z20. Y5. K3.".
+    ''' the address words. W and a line feed, which no line read from a file holds, serve as
+    ''' temporary holders, which makes each swap an exchange. Example with AxisFlag 1:
+    ''' "G02 X10. Y20. Z-5. J3." becomes "G03 X10. Z20. Y5. K3.".
     ''' </summary>
     Private Sub Henshu()
         Dim aa As Integer
@@ -203,15 +204,15 @@ Public Class FormAxisRotation
                     ' A negated negative value reads "Y--5."; dropping the "--" leaves the
                     ' positive "Y5.".
                     ma = ma.Replace("--", "")
-                    ' G02 and G03 are exchanged through G04, and G41 and G42 through G43. This
-                    ' keeps the arc direction and cutter compensation side correct on the mirrored
-                    ' side.
-                    ma = ma.Replace("G03", "G04")
+                    ' G02 and G03 are exchanged, and so are G41 and G42, through a line feed, so a
+                    ' dwell G04 or a tool length G43 stays as it is. This keeps the arc direction
+                    ' and cutter compensation side correct on the mirrored side.
+                    ma = ma.Replace("G03", vbLf)
                     ma = ma.Replace("G02", "G03")
-                    ma = ma.Replace("G04", "G02")
-                    ma = ma.Replace("G42", "G43")
+                    ma = ma.Replace(vbLf, "G02")
+                    ma = ma.Replace("G42", vbLf)
                     ma = ma.Replace("G41", "G42")
-                    ma = ma.Replace("G43", "G41")
+                    ma = ma.Replace(vbLf, "G41")
                 ElseIf AxisFlag = 2 Then
                     ' The axes rotate cyclically: old X becomes Y, old Y becomes Z, old Z becomes
                     ' X. No sign changes, so arc and compensation codes stay as they are.
@@ -237,12 +238,12 @@ Public Class FormAxisRotation
                     ma = ma.Replace("J", "K")
                     ma = ma.Replace("I", "J-")
                     ma = ma.Replace("--", "")
-                    ma = ma.Replace("G03", "G04")
+                    ma = ma.Replace("G03", vbLf)
                     ma = ma.Replace("G02", "G03")
-                    ma = ma.Replace("G04", "G02")
-                    ma = ma.Replace("G42", "G43")
+                    ma = ma.Replace(vbLf, "G02")
+                    ma = ma.Replace("G42", vbLf)
                     ma = ma.Replace("G41", "G42")
-                    ma = ma.Replace("G43", "G41")
+                    ma = ma.Replace(vbLf, "G41")
                 End If
                 ListBox2.Items(aa) = ma
             End If

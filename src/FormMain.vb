@@ -2,27 +2,20 @@ Imports System.Threading
 Imports System.IO
 Public Class FormMain
     Dim objMutex As Mutex
+    ' Set when another instance already runs; this one then closes without touching Parameter.ini.
+    Dim DoubleStart As Boolean
 
     Private Sub FormMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The mutex name is system-wide, so any process holding "AxisRot" counts as a running
         ' instance; WaitOne(0) tests without waiting.
         objMutex = New Mutex(False, "AxisRot")
-        '２重起動の制御
-        If objMutex.WaitOne(0, False) = False Then
-            If English Then
-                MessageBox.Show("Already Program has started!")
-            Else
-                MessageBox.Show("すでにアプリケーションが起動しています。")
-            End If
-            Me.Close()
-        End If
 
+        Dim sr As StreamReader = Nothing
         Try
             'カレントディレクトリ
             Curdr = Application.StartupPath
 
             '言語設定ファイルの参照
-            Dim sr As StreamReader
             If System.IO.File.Exists(Curdr & "\Language.ini") Then
                 sr = New StreamReader(Curdr & "\Language.ini")
                 Dim dmy As String = ""
@@ -63,7 +56,7 @@ Public Class FormMain
             If System.IO.File.Exists(Curdr & "\Parameter.ini") Then
                 ' Lines are read in the same order FormClosing writes them. A missing or
                 ' non-numeric line makes CInt/CDbl throw, values already read are kept, and the
-                ' Catch below reports it.
+                ' Catch below closes the file and reports it.
                 sr = New StreamReader(Curdr & "\Parameter.ini")
                 UseEditor = sr.ReadLine
                 FastX = CInt(sr.ReadLine)
@@ -73,20 +66,34 @@ Public Class FormMain
                 G01Hosei = CDbl(sr.ReadLine)
                 sr.Close()
             End If
-            '画面表示（言語）
-            Hyoji()
         Catch ex As Exception
+            If sr IsNot Nothing Then sr.Close()
             MsgBox(Curdr & "\Language.iniまたは、Parameter.iniファイルが読めません。" & vbCrLf & ex.Message)
         End Try
+
+        '２重起動の制御 (after Language.ini is read, so the message is in the chosen language)
+        If objMutex.WaitOne(0, False) = False Then
+            If English Then
+                MessageBox.Show("Already Program has started!")
+            Else
+                MessageBox.Show("すでにアプリケーションが起動しています。")
+            End If
+            DoubleStart = True
+            Me.Close()
+            Exit Sub
+        End If
+
+        '画面表示（言語）
+        Hyoji()
 
     End Sub
 
     Private Sub BtnStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnStart.Click
-        Dim FormAxisRot As New FormAxisRotation
-
-        ' The dialog opens only when the check returns True.
+        ' The dialog is made and opens only when the check returns True, and is freed after it.
         If UserRightCheck.UserCheckRight = True Then
+            Dim FormAxisRot As New FormAxisRotation
             FormAxisRot.ShowDialog()
+            FormAxisRot.Dispose()
         Else
             Exit Sub
         End If
@@ -166,6 +173,7 @@ Public Class FormMain
     Private Sub FormMain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Dim sw As System.IO.StreamWriter
 
+        If DoubleStart Then objMutex.Close() : Exit Sub
         sw = New StreamWriter(Curdr & "\Parameter.ini")
 
         sw.WriteLine(UseEditor)
@@ -179,11 +187,11 @@ Public Class FormMain
     End Sub
 
     Private Sub btnPlot_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPlot.Click
-        Dim FormNC As New FormNCdisp
-
         If UserRightCheck.UserCheckRight = True Then
 
+            Dim FormNC As New FormNCdisp
             FormNC.ShowDialog()
+            FormNC.Dispose()
 
         Else
             Exit Sub
@@ -198,10 +206,10 @@ Public Class FormMain
     End Sub
 
     Private Sub btn90rot_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn90rot.Click
-        Dim Form90Rot As New Form90Rotation
-
         If UserRightCheck.UserCheckRight = True Then
+            Dim Form90Rot As New Form90Rotation
             Form90Rot.ShowDialog()
+            Form90Rot.Dispose()
         Else
             Exit Sub
         End If

@@ -18,7 +18,7 @@ Public Class DisplayTests
         Dim nc = Path.Combine(d, "T1")
         File.WriteAllText(nc, "G00X10.Y0." & vbLf & "G01X40.F600" & vbLf & "G02X50.Y-10.R10." & vbLf & "G03X40.Y-20.I-10." & vbLf & "G02X30.Y-10.R-10." & vbLf & "G18G02X20.Z10.K10.")
         FastX = 6000 : FastY = 6000 : FastZ = 3000 : G00Hosei = 0.5 : G01Hosei = 0.2
-        Pmd(3) = 0
+        Pmd(3) = 5 ' left by an earlier run
         GetNcTime3(nc)
         Assert.Equal(0.6, NcTime0, 6)
         Assert.Equal(10 + 30 + 50 * Math.PI, NcLeng, 6)

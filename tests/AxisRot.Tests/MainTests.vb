@@ -21,8 +21,24 @@ Public Class MainTests
         Dim g As New FormMain, dlg As New Dialogs
         dlg.Run(Sub() g.Show())
         Assert.Contains("Parameter.iniファイルが読めません。", dlg.Messages.Single)
-        GC.Collect() : GC.WaitForPendingFinalizers() ' Load leaves the reader open after the error
         g.Close()
+        ' A second start while this thread holds the program's mutex closes and leaves Parameter.ini alone.
+        Dim ini = Path.Combine(Application.StartupPath, "Parameter.ini")
+        File.SetLastWriteTime(ini, New Date(2000, 1, 1))
+        Using m As New Threading.Mutex(False, "AxisRot")
+            Assert.True(m.WaitOne(0))
+            Dim h As FormMain = Nothing, dlg2 As New Dialogs
+            Dim other As New Threading.Thread(Sub()
+                                                  h = New FormMain
+                                                  dlg2.Run(Sub() h.Show())
+                                              End Sub)
+            other.SetApartmentState(Threading.ApartmentState.STA)
+            other.Start() : other.Join()
+            m.ReleaseMutex()
+            Assert.Equal({"すでにアプリケーションが起動しています。"}, dlg2.Messages)
+            Assert.True(h.IsDisposed)
+        End Using
+        Assert.Equal(New Date(2000, 1, 1), File.GetLastWriteTime(ini))
     End Sub
 
     <Fact>

@@ -1,5 +1,5 @@
 Public Class RotationTests
-    Private Const Src As String = "%" & vbLf & "G01X10.Y-20.Z-5.F300" & vbLf & "G02X0.Y0.J3.G41" & vbLf & "(X1 COMMENT)"
+    Private Const Src As String = "%" & vbLf & "G01X10.Y-20.Z-5.F300" & vbLf & "G02X0.Y0.J3.G41" & vbLf & "(X1 COMMENT)" & vbLf & "G04P500" & vbLf & "G43H1"
 
     <Fact>
     Public Sub AxisRotationWritesEachDirectionAndKeepsTheList()
@@ -25,7 +25,7 @@ Public Class RotationTests
             dlg.Run(Sub() f.BtnStart.PerformClick())
             Assert.Equal({"完了！"}, dlg.Messages)
             Dim lines = File.ReadAllLines(Path.Combine(d, "O1000R" & n))
-            Assert.Equal("%|" & expect(n - 1) & "|(X1 COMMENT)", String.Join("|", lines))
+            Assert.Equal("%|" & expect(n - 1) & "|(X1 COMMENT)|G04P500|G43H1", String.Join("|", lines))
             f.Close()
         Next
         Dim g As New FormAxisRotation
@@ -63,7 +63,7 @@ Public Class RotationTests
     <Fact>
     Public Sub NinetyRotationRightLeftAndHalfTurnAndKeepsTheList()
         Dim d = TestDir.Fresh()
-        File.WriteAllText(Path.Combine(d, "P1"), "%" & vbLf & "G01X10.Y-5.F100" & vbLf & "G03X0.Y0.I-5.J2.")
+        File.WriteAllText(Path.Combine(d, "P1"), "%" & vbLf & "G01X10.Y-5.F100" & vbLf & "G03X0.Y0.I-5.J2." & vbLf & "G43H1")
         Dim expect() As String = {"(RIGHT 90 DEGREE ROTATION)|G01Y-10.X-5.F100|G03Y-0.X0.J5.I2.",
                                   "(LEFT 90 DEGREE ROTATION)|G01Y10.X5.F100|G03Y0.X-0.J-5.I-2.",
                                   "(180 DEGREE ROTATION)|G01X-10.Y5.F100|G03X-0.Y-0.I5.J-2."}
@@ -82,7 +82,7 @@ Public Class RotationTests
             rb(rl - 1).Checked = True
             dlg.Run(Sub() f.BtnStart.PerformClick())
             Assert.Equal({"完了！"}, dlg.Messages)
-            Assert.Equal("%|" & expect(rl - 1), String.Join("|", File.ReadAllLines(Path.Combine(d, "P1R" & rl))))
+            Assert.Equal("%|" & expect(rl - 1) & "|G43H1", String.Join("|", File.ReadAllLines(Path.Combine(d, "P1R" & rl))))
             f.Close()
         Next
         Dim g As New Form90Rotation
