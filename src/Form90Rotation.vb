@@ -203,7 +203,7 @@ Public Class Form90Rotation
         Me.Close()
     End Sub
 
-    Private Sub FormNcMirror_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub Form90Rotation_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Dim j As Integer
         ' A90Rot.ini holds one value per line: the add string, the rotation (1 right, 2 left, 3
         ' 180), the naming rule (1 head, 2 tail, 3 extension), the unit (1 is 1/1, 2 is 1/1000, 3

@@ -254,7 +254,7 @@ Public Class FormAxisRotation
         Me.Close()
     End Sub
 
-    Private Sub FormNcMirror_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub FormAxisRotation_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
 
         Dim FName, bb As String
         Dim buf As Integer
@@ -263,8 +263,8 @@ Public Class FormAxisRotation
         '初期値設定ファイル
         Sw = New System.IO.StreamWriter(Curdr & "\AxisRot.ini")
 
-        ' The line order here must match the reading order in FormNcMirror_Load: add string, name
-        ' mode, direction, unit, folder.
+        ' The line order here must match the reading order in FormAxisRotation_Load: add string,
+        ' name mode, direction, unit, folder.
         Sw.WriteLine(TextAdd.Text)  '追加文字列
 
         If RBtn1.Checked = True Then     '先頭追加
@@ -315,7 +315,7 @@ Public Class FormAxisRotation
         '終了
     End Sub
 
-    Private Sub FormNcMirror_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormAxisRotation_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim kk, buf As Integer
         Dim IStr As String
 
