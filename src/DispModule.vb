@@ -1090,7 +1090,7 @@ Module DispModule
         ' G41 offv(L1, off) 
         ' G42 offv(L1, -off)
 
-        Dim LL3 As New Line(), andL As Integer
+        Dim andL As Integer
         ' A near-zero line only raises a message; the offset is still built.
         If L1.Leng() < 0.01 Then MsgBox(" *k210* line length is almost zero.  continue ")
 
@@ -1375,8 +1375,6 @@ Module DispModule
     ''' the next entity. Returns 1 when G41, G42 or G40 arrives in G02/G03 mode, otherwise 0.
     ''' </summary>
     Function tk300(ByVal off As Double, ByVal iar As Integer, ByVal iap As Integer, ByVal ien As Integer, ByVal rad As Double, ByVal arwl As Double) As Object
-        Dim Q01(4) As Double, Q02(4) As Double, Q21(4) As Double, Q22(4) As Double
-        Dim Pk As New Pnt()
         '   off as mm    iar as integer 
 
         ' 送り速度とコードの出力  igx(1),out(2),out(6),out(7)   
@@ -1535,8 +1533,6 @@ Module DispModule
         ' 1         G17                off as no offset         G00 G01 G02 G03
         ' 2         G18                off as no offset         G00 G01 G02 G03
         ' 3         G19                off as no offset         G00 G01 G02 G03
-        Dim Pk As New Pnt()
-
         '2019.07.08        igx(3) as G41G42  ,     G00G01G02G03   (=typex==1)
         tk300x = 0
         ' The plane is taken from the block before AD2 is built, so trarc3D uses it.
@@ -1657,7 +1653,6 @@ Module DispModule
         Dim abd As Integer, bc As Double, bd As Double, GG As Double
         Dim LQ As New Line(), LQQ As New Line()
         Dim Pa As Object = New Pnt(), Pb As Object = New Pnt(), Pc As New Pnt(), vb As New Pnt()
-        Dim CirA As New Circle(), CirB As New Circle()
         '201812.18 12.22
         'itetype1 1=G01 2=G02 G03   
         'allways OL== last tool line
@@ -1831,7 +1826,6 @@ Module DispModule
         Dim abd As Integer, bc As Double, bd As Double
         Dim LQ As New Line(), LQQ As New Line()
         Dim Pa As Object = New Pnt(), Pb As Object = New Pnt(), Pc As New Pnt()
-        Dim CirA As New Circle(), CirB As New Circle()
         '201812.18 12.22
         'itetype1 1=G01 2=G02 G03   
         'allways OL== last tool line

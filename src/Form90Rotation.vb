@@ -4,7 +4,7 @@ Public Class Form90Rotation
     Private Sub BtnSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnSelect.Click
         Dim fs As String
         Dim DirFlg, Pos, Cnt As Integer
-        Dim Fname, sFname As String
+        Dim sFname As String
 
         OpenFileDialog1.Filter = "All files (*.*)|*.*"
         OpenFileDialog1.InitialDirectory = txtDir.Text
@@ -36,10 +36,10 @@ Public Class Form90Rotation
     Private Sub BtnStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnStart.Click
         Dim fn, Fname As String
         Dim AddString As String
-        Dim HaikiReto, RanReto, NewFlg As Integer
-        Dim Fnum, NumA, RLReto, RowNum As Integer
+        Dim HaikiReto As Integer
+        Dim NumA, RLReto, RowNum As Integer
         Dim Path As String
-        Dim FName2, NewFName As String
+        Dim FName2 As String
         Dim NewFPath, str As String
         Dim Snum As Integer
 
