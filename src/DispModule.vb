@@ -1123,9 +1123,9 @@ Module DispModule
                 out(7) = -1 * out(7)
             End If
             ' Circles of radius R around both ends meet at the two candidate centers P1 and P2.
-            Cir1 = New Circle(CType(Arc1.Spt, Pnt), out(7))
-            Cir2 = New Circle(CType(Arc1.Ept, Pnt), out(7))
-            Dim iok As Integer = Cir1.Intsect(Cir2, P1, P2)
+            Cir1 = New Circle(Arc1.Spt, out(7))
+            Cir2 = New Circle(Arc1.Ept, out(7))
+            Cir1.Intsect(Cir2, P1, P2)
             Dim Lc As New Line(Cir1.Cpt, Cir2.Cpt)
             ' After this swap, the choice below depends only on the G code and the sign of R.
             If Lc.RorL(P1) = 2 Then
@@ -1170,9 +1170,9 @@ Module DispModule
                 irev = 1
                 out(7) = -1 * out(7)
             End If
-            Dim Cir1 As New Circle(CType(Dat1.Spt2, Pnt), out(7))
-            Dim Cir2 As New Circle(CType(Dat1.Ept2, Pnt), out(7))
-            Dim iok As Integer = Cir1.Intsect(Cir2, P1, P2)
+            Dim Cir1 As New Circle(Dat1.Spt2, out(7))
+            Dim Cir2 As New Circle(Dat1.Ept2, out(7))
+            Cir1.Intsect(Cir2, P1, P2)
             Dim Lc As New Line(Cir1.Cpt, Cir2.Cpt)
             If Lc.RorL(P1) = 2 Then
                 P2 = P1.Chgpnt(P2)
