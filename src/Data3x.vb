@@ -295,9 +295,8 @@ Public Class Data3x
         Dim Cp As Pnt
         Dim PAI As Double
 
-        ' 4*Atan(1) is pi, so PAI holds a full turn of 2*pi once doubled below.
-        PAI = 4 * Atan(1)
-        PAI = 2 * PAI
+        ' PAI holds a full turn.
+        PAI = 2 * PI
 
         Cp = Cpt2()
         Sp = Spt2()
