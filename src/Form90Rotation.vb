@@ -363,7 +363,7 @@ Public Class Form90Rotation
         End If
 
         ' The quotes keep a path with spaces together as one argument to the editor.
-        Shell(UseEditor & " " & Chr(34) & NcFile & Chr(34) & " ", AppWinStyle.NormalFocus)
+        Shell(UseEditor & " " & ControlChars.Quote & NcFile & ControlChars.Quote & " ", AppWinStyle.NormalFocus)
     End Sub
 
     Private Sub btnDispSub_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDisp.Click
