@@ -22,11 +22,11 @@ Namespace AxisRot_UserMath
             End If
         End Sub
 
-        Public Sub line(L As Object)
-            Widen(1, CDbl(L.SP.X))
-            Widen(2, CDbl(L.SP.Y))
-            Widen(1, CDbl(L.EP.X))
-            Widen(2, CDbl(L.EP.Y))
+        Public Sub line(L As Line)
+            Widen(1, L.SP.X)
+            Widen(2, L.SP.Y)
+            Widen(1, L.EP.X)
+            Widen(2, L.EP.Y)
         End Sub
 
         ' Q as given by Arc.toArray: Q(1), Q(2) centre, Q(3) radius.
